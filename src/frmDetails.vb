@@ -395,6 +395,7 @@ Friend Class frmDetails
 		' columns filled.
 		UpdateColumn(True, True, False)
 		UpdateColumn(False, True, True)
+		EnableOKButton()
 		
 ExpectedExit: 
 		CalBase.utils.Log("leaving", CLASS_NAME, "InitializeForm")

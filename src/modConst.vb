@@ -159,4 +159,9 @@ Module modConst
     Public Const ICON_FORM_DETAILS_RIGHT1 As Integer = 4412
     Public Const ICON_FORM_DETAILS_RIGHT2 As Integer = 4413
 
+    ' Ergebnis von CompareAppts: Anzahl der verschiedenen Felder
+    Public Enum enuEqualityLevel
+        elEqual = 0
+    End Enum
+
 End Module
