@@ -1,24 +1,23 @@
 ' Forms share one display and the modules' state, so the tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>
-''' Acts on a dialog from the test while its ShowDialog runs: the action runs once, from
-''' Application.Idle, on the first visible open form of type T.
-''' </summary>
 Friend Module Dialogs
-    Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+    ''' <summary>
+    ''' Acts on a dialog from the test while its ShowDialog runs: the action runs once, from
+    ''' Application.Idle, on the newest visible open form of type T. Gives back the handler, for a
+    ''' test whose dialog must not open to remove.
+    ''' </summary>
+    Function WhenShown(Of T As Form)(ByVal act As Action(Of T)) As EventHandler
         Dim handler As EventHandler = Nothing
         handler = Sub(sender, e)
-                      For Each frm As Form In Application.OpenForms
-                          If TypeOf frm Is T AndAlso frm.Visible Then
-                              RemoveHandler Application.Idle, handler
-                              act(DirectCast(frm, T))
-                              Exit For
-                          End If
-                      Next
+                      Dim frmShown = Application.OpenForms.OfType(Of T).LastOrDefault(Function(frm) frm.Visible)
+                      If frmShown Is Nothing Then Exit Sub
+                      RemoveHandler Application.Idle, handler
+                      act(frmShown)
                   End Sub
         AddHandler Application.Idle, handler
-    End Sub
+        Return handler
+    End Function
 
     ''' <summary>
     ''' A new item starting at that hour, with the Boolean user property ReadOnly set as the
