@@ -54,8 +54,8 @@ Friend Class frmConfirmations
 		End With
 		
 		With mnuAction.Items
-			.Add(ExLoadResString(TXT_FORM_CONFIRM_MENU_CONFIRM), Nothing, AddressOf mnuConfirm_Click)
-			.Add(ExLoadResString(TXT_FORM_CONFIRM_MENU_REFUSE), Nothing, AddressOf mnuRefuse_Click)
+			.Add(ExLoadResString(TXT_FORM_CONFIRM_MENU_CONFIRM), Nothing, AddressOf mnuCheck_Click).Tag = True
+			.Add(ExLoadResString(TXT_FORM_CONFIRM_MENU_REFUSE), Nothing, AddressOf mnuCheck_Click).Tag = False
 			.Add(New ToolStripSeparator)
 			' The ten single action bits, CreateM (1) through ChangeB (512).
 			intAction = glngActionCreateM
@@ -173,22 +173,15 @@ ExpectedErrorHandler:
 		
 	End Sub
 	
-	Private Sub mnuConfirm_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	''' <summary>
+	''' Confirm (Tag True) checks the selected rows, Refuse (Tag False) unchecks them.
+	''' </summary>
+	Private Sub mnuCheck_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 		
 		Dim lvwItem As ListViewItem
 		
 		For Each lvwItem In lvwAppts.SelectedItems
-			lvwItem.Checked = True
-		Next lvwItem
-		
-	End Sub
-	
-	Private Sub mnuRefuse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-		
-		Dim lvwItem As ListViewItem
-		
-		For Each lvwItem In lvwAppts.SelectedItems
-			lvwItem.Checked = False
+			lvwItem.Checked = eventSender.Tag
 		Next lvwItem
 		
 	End Sub

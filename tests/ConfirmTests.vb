@@ -48,11 +48,12 @@ Public Class ConfirmTests
     End Sub
 
     <Fact>
-    Sub RowsInStartOrderAndUncheckedRowGetsNothingOnOk()
+    Sub RowsInStartOrderAndRefusedRowGetsNothingOnOk()
         Dim strRows() As String = Nothing
         WhenShown(Of frmConfirmations)(Sub(frm)
                                            strRows = Rows(frm)
-                                           frm.lvwAppts.Items(2).Checked = False
+                                           frm.lvwAppts.Items(2).Selected = True
+                                           ClickMenu(frm, ExLoadResString(TXT_FORM_CONFIRM_MENU_REFUSE))
                                            frm.cmdOK.PerformClick()
                                        End Sub)
         Assert.True(NewConfirm().Evaluate())

@@ -31,7 +31,7 @@ Public Module ErrorHandler
 End Module
 
 Public Module utils
-    Public Const DATE_FORMAT As String = "yyyy-MM-dd HH:mm"
+    Private Const DATE_FORMAT As String = "yyyy-MM-dd HH:mm"
 
     Public Sub Log(ByVal message As String, ByVal className As String, ByVal procName As String)
         Trace.WriteLine(className & "." & procName & ": " & message)
