@@ -23,7 +23,8 @@ Module Program
                 .EndDate = strFields(5), .Location = strFields(6), .Description = strFields(7).Replace("\n", vbCrLf),
                 .SyncAction = CInt(strFields(8))}
             cit.UserProperties("SisterKey").StringValue = strFields(2)
-            ' The calling program sets its Boolean user property ReadOnly on every item (CompareAppts reads it with CBool).
+            ' The calling program sets its Boolean user property ReadOnly on every item
+            ' (CompareAppts reads it with CBool).
             cit.UserProperties("ReadOnly").StringValue = "False"
             colLists(Array.IndexOf(KINDS, strFields(0))).Add(cit)
             colAll.Add(cit)
