@@ -237,7 +237,7 @@ Friend Class frmDetails
 		mbSlaveModified = (CompareAppts(mcitSlaveShadow, gcitSlaveAppt, False) > enuEqualityLevel.elEqual)
 		
 		If bTwoItems Then
-			If mbMasterModified And mbSlaveModified Then
+			If mbMasterModified Or mbSlaveModified Then
 				CopyAppt(mcitMasterShadow, gcitMasterAppt, True)
 				CopyAppt(mcitSlaveShadow, gcitSlaveAppt, True)
 			End If

@@ -634,6 +634,7 @@ ErrorHandler:
             objRes = My.Resources.ResourceManager.GetObject("ico" + intResID.ToString)
             If Not objRes Is Nothing Then
                 bmpPicture = CType(objRes, System.Drawing.Icon).ToBitmap
+                CType(objRes, System.Drawing.Icon).Dispose()
                 bmpPicture.Tag = intResID
             End If
         Catch

@@ -34,8 +34,9 @@ Public Class DetailsTests
             Assert.False(frm.MasterModified)
             Assert.True(frm.SlaveModified)
         End Using
-        ' Only one side changed: the caller's items stay as they were.
-        Assert.Equal("Review moved", mcitSlave.Subject)
+        ' Only the slave changed, and its copied fields reach the caller's item.
+        Assert.Equal("Review", mcitSlave.Subject)
+        Assert.Equal("Room 1", mcitSlave.Location)
     End Sub
 
     <Fact>
