@@ -295,44 +295,44 @@ Friend Class frmDetails
 			
 		End If
 		
-		Me.Text = ExLoadResString(4300)
+		Me.Text = ExLoadResString(TXT_FORM_DETAILS_CAPTION)
 		
-		cmdOK.Text = ExLoadResString(4311)
+		cmdOK.Text = ExLoadResString(TXT_FORM_DETAILS_BUTTON_OK)
 		
-		cmdHelp.Text = ExLoadResString(4313)
+		cmdHelp.Text = ExLoadResString(TXT_FORM_DETAILS_BUTTON_HELP)
 		
 		With lvwAppts.Columns
 			.Clear()
-			.Add(ExLoadResString(4321))
-			.Add(ExLoadResString(4322))
-			.Add(ExLoadResString(4323))
+			.Add(ExLoadResString(TXT_FORM_DETAILS_LVW_COL1))
+			.Add(ExLoadResString(TXT_FORM_DETAILS_LVW_COL2))
+			.Add(ExLoadResString(TXT_FORM_DETAILS_LVW_COL3))
 		End With
 		strEmptyStrings = New String() {"", ""}
 		
 		' The row order matters: Description must be index 1, and Dummy and LastModified must stay
 		' the last two rows, because UpdateIcons and lvwAppts_Click rely on those positions.
-		lvwAppts.Items.Add("Subject", ExLoadResString(4331), 0).SubItems.AddRange(strEmptyStrings)
-		lvwAppts.Items.Add("Description", ExLoadResString(4340), 0).SubItems.AddRange(strEmptyStrings)
-		lvwAppts.Items.Add("StartDate", ExLoadResString(4332), 0).SubItems.AddRange(strEmptyStrings)
-		lvwAppts.Items.Add("EndDate", ExLoadResString(4333), 0).SubItems.AddRange(strEmptyStrings)
-		lvwAppts.Items.Add("Location", ExLoadResString(4334), 0).SubItems.AddRange(strEmptyStrings)
-		lvwAppts.Items.Add("Transparency", ExLoadResString(4335), 0).SubItems.AddRange(strEmptyStrings)
-		lvwAppts.Items.Add("Classification", ExLoadResString(4338), 0).SubItems.AddRange(strEmptyStrings)
-		lvwAppts.Items.Add("Attendees", ExLoadResString(4339), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("Subject", ExLoadResString(TXT_FORM_DETAILS_FIELD_SUBJECT), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("Description", ExLoadResString(TXT_FORM_DETAILS_FIELD_BODY), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("StartDate", ExLoadResString(TXT_FORM_DETAILS_FIELD_STARTDATE), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("EndDate", ExLoadResString(TXT_FORM_DETAILS_FIELD_ENDDATE), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("Location", ExLoadResString(TXT_FORM_DETAILS_FIELD_LOCATION), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("Transparency", ExLoadResString(TXT_FORM_DETAILS_FIELD_TRANSPARENCY), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("Classification", ExLoadResString(TXT_FORM_DETAILS_FIELD_CLASSIFICATION), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("Attendees", ExLoadResString(TXT_FORM_DETAILS_FIELD_ATTENDEES), 0).SubItems.AddRange(strEmptyStrings)
 		lvwAppts.Items.Add("UPAllDayEvent", GetUPName("AllDayEvent"), 0).SubItems.AddRange(strEmptyStrings)
 		lvwAppts.Items.Add("UPApptType", GetUPName("AppointmentType"), 0).SubItems.AddRange(strEmptyStrings)
 		lvwAppts.Items.Add("UPReadOnly", GetUPName("ReadOnly"), 0).SubItems.AddRange(strEmptyStrings)
 		lvwAppts.Items.Add("Dummy", "_________________________", 0).SubItems.AddRange(strEmptyStrings)
-		lvwAppts.Items.Add("LastModified", ExLoadResString(4336), 0).SubItems.AddRange(strEmptyStrings)
+		lvwAppts.Items.Add("LastModified", ExLoadResString(TXT_FORM_DETAILS_FIELD_LASTMODIFIED), 0).SubItems.AddRange(strEmptyStrings)
 		
 		If bTwoItems Then
-			iCaptionName = 4303
+			iCaptionName = TXT_FORM_DETAILS_CAPTION_BOTH
 		Else
 			' With a single item, the caption names whichever side is present.
 			If gcitMasterAppt Is Nothing Then
-				iCaptionName = 4302
+				iCaptionName = TXT_FORM_DETAILS_CAPTION_SM
 			Else
-				iCaptionName = 4301
+				iCaptionName = TXT_FORM_DETAILS_CAPTION_MS
 			End If
 		End If
 		
@@ -377,18 +377,18 @@ Friend Class frmDetails
 		cmdRLSingle.Visible = bEnabled
 		
 		If bEnabled Then
-			cmdLRSingle.Image = LoadLocalResPicture(4412)
-			cmdLRAll.Image = LoadLocalResPicture(4413)
-			cmdRLSingle.Image = LoadLocalResPicture(4410)
-			cmdRLAll.Image = LoadLocalResPicture(4411)
+			cmdLRSingle.Image = LoadLocalResPicture(ICON_FORM_DETAILS_RIGHT1)
+			cmdLRAll.Image = LoadLocalResPicture(ICON_FORM_DETAILS_RIGHT2)
+			cmdRLSingle.Image = LoadLocalResPicture(ICON_FORM_DETAILS_LEFT1)
+			cmdRLAll.Image = LoadLocalResPicture(ICON_FORM_DETAILS_LEFT2)
 		End If
 		
 		cmdOK.Visible = bEnabled
 		
 		If bEnabled Then
-			cmdCancel.Text = ExLoadResString(4312)
+			cmdCancel.Text = ExLoadResString(TXT_FORM_DETAILS_BUTTON_CANCEL)
 		Else
-			cmdCancel.Text = ExLoadResString(4314)
+			cmdCancel.Text = ExLoadResString(TXT_FORM_DETAILS_BUTTON_CLOSE)
 		End If
 		
 		' The master column is filled without icons first, because the comparison needs both

@@ -508,26 +508,26 @@ ErrorHandler:
         Dim intPos As Integer
 
         Select Case pintAction
-            Case 1
-                intRes = 4532
-            Case 2
-                intRes = 4533
-            Case 4
-                intRes = 4534
-            Case 8
-                intRes = 4535
-            Case 16
-                intRes = 4536
-            Case 32
-                intRes = 4537
-            Case 64
-                intRes = 4538
-            Case 128
-                intRes = 4539
-            Case 256
-                intRes = 4540
-            Case 512
-                intRes = 4541
+            Case glngActionCreateM
+                intRes = TXT_FORM_CONFIRM_MENU_CREATEM
+            Case glngActionCreateS
+                intRes = TXT_FORM_CONFIRM_MENU_CREATES
+            Case glngActionDeleteM
+                intRes = TXT_FORM_CONFIRM_MENU_DELETEM
+            Case glngActionDeleteS
+                intRes = TXT_FORM_CONFIRM_MENU_DELETES
+            Case glngActionDeleteB
+                intRes = TXT_FORM_CONFIRM_MENU_DELETEB
+            Case glngActionRecreateM
+                intRes = TXT_FORM_CONFIRM_MENU_RECREATEM
+            Case glngActionRecreateS
+                intRes = TXT_FORM_CONFIRM_MENU_RECREATES
+            Case glngActionChangeM
+                intRes = TXT_FORM_CONFIRM_MENU_CHANGEM
+            Case glngActionChangeS
+                intRes = TXT_FORM_CONFIRM_MENU_CHANGES
+            Case glngActionChangeB
+                intRes = TXT_FORM_CONFIRM_MENU_CHANGEB
             Case Else
                 intRes = 0
         End Select
