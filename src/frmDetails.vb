@@ -42,15 +42,12 @@ Friend Class frmDetails
 		
 		Dim lReadObject As CalBase.CItem
 		Dim lWriteObject As CalBase.CItem
-		Dim siFieldIndex As Short
 		Dim litem As ListView.ListViewItemCollection
 		
 		If bToMaster Then
-			siFieldIndex = csyncDirectionR2L
 			lReadObject = mcitSlaveShadow
 			lWriteObject = mcitMasterShadow
 		Else
-			siFieldIndex = csyncDirectionL2R
 			lReadObject = mcitMasterShadow
 			lWriteObject = mcitSlaveShadow
 		End If
@@ -82,7 +79,7 @@ Friend Class frmDetails
 	''' </summary>
 	Private Sub EnableOKButton()
 		
-		EnableOKButton((CompareAppts(mcitMasterShadow, mcitSlaveShadow, False) = enuEqualityLevel.elEqual))
+		EnableOKButton(CompareAppts(mcitMasterShadow, mcitSlaveShadow, False) = enuEqualityLevel.elEqual)
 		
 	End Sub
 	
@@ -118,7 +115,7 @@ Friend Class frmDetails
 		litem.Item("Subject").SubItems.Item(Index).Text = cit.Subject
 		' The list shows only the first line of the description. The full text is kept in
 		' mstrBodyText for the comparison and for the details view.
-		litem.Item("Description").SubItems.Item(Index).Text = first_line((cit.Description))
+		litem.Item("Description").SubItems.Item(Index).Text = first_line(cit.Description)
 		mstrBodyText(Index - 1) = cit.Description
 		mintCount = mintCount + 1
 		litem.Item("StartDate").SubItems.Item(Index).Text = cit.StartDate
